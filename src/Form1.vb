@@ -252,7 +252,7 @@ Public Class Form1
                 End If
             End If
         ElseIf saveRange.Checked Then
-            Dim bufMsgNumWillBe As Integer = rangeEnd.Text - rangeStart.Text + 1
+            Dim bufMsgNumWillBe As Integer = Math.Min(CInt(rangeEnd.Text), lastArticleNo) - rangeStart.Text + 1
             If bufMsgNumWillBe <= limitNumber.Text Then
                 fileNumWillBe = 1
             Else
