@@ -24,6 +24,10 @@ Public Class DownloadTests
         Return IO.File.ReadAllText(IO.Path.Combine(folder, name), Text.Encoding.GetEncoding("euc-jp"))
     End Function
 
+    Private Function SavedNames() As IEnumerable(Of String)
+        Return IO.Directory.GetFiles(folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(n) n)
+    End Function
+
     ''' <summary>The message numbers in a saved file, in their order; 0 for a failed one.</summary>
     Private Function Numbers(ByVal name As String) As String
         Return String.Join(",", Text.RegularExpressions.Regex.Matches(Saved(name), "target=""_blank"">No\.([0-9]+)</a></td></tr>|No\.[0-9]+ の取得に失敗しました").
@@ -34,7 +38,7 @@ Public Class DownloadTests
     Public Sub AllMessagesAreSavedNewestFirstIntoNumberedFiles()
         SetBox("limitNumber", "4")
         Assert.Equal({"終了しました。"}, Execute("OK"))
-        Assert.Equal({"board1.html", "board2.html", "board3.html"}, IO.Directory.GetFiles(folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(n) n))
+        Assert.Equal({"board1.html", "board2.html", "board3.html"}, SavedNames())
         Assert.Equal({"11,10,9,8", "7,6,5,4", "0,2,1"}, {Numbers("board1.html"), Numbers("board2.html"), Numbers("board3.html")})
         Dim last As String = Saved("board3.html")
         Assert.StartsWith("<html><body>", last)
@@ -46,7 +50,7 @@ Public Class DownloadTests
         Array.ForEach(IO.Directory.GetFiles(folder), AddressOf IO.File.Delete)
         SetBox("limitNumber", "1")
         Assert.Equal({"終了しました。"}, Execute("OK"))
-        Assert.Equal(Enumerable.Range(1, 11).Select(Function(n) "board" & n.ToString("00") & ".html"), IO.Directory.GetFiles(folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(n) n))
+        Assert.Equal(Enumerable.Range(1, 11).Select(Function(n) "board" & n.ToString("00") & ".html"), SavedNames())
         Assert.Equal("11", Numbers("board01.html"))
         Quit(form)
     End Sub
@@ -59,7 +63,7 @@ Public Class DownloadTests
         SetBox("rangeEnd", "99")
         SetBox("limitNumber", "2")
         Assert.Equal({"終了しました。"}, Execute("OK"))
-        Assert.Equal({"board1.html", "board2.html"}, IO.Directory.GetFiles(folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(n) n))
+        Assert.Equal({"board1.html", "board2.html"}, SavedNames())
         Assert.Equal({"9,10", "11"}, {Numbers("board1.html"), Numbers("board2.html")})
         Quit(form)
     End Sub
