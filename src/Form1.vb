@@ -78,7 +78,7 @@ Public Class Form1
             folderToSave.Text = folderToSave.Text & "\"
         End If
         If Not IO.Directory.Exists(folderToSave.Text) Then
-            Dim bufResult As DialogResult = MsgBox("存在しない保存先フォルダです。作成しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, msgBoxTitle())
+            Dim bufResult As DialogResult = MsgBox("存在しない保存先フォルダです。作成しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, msgBoxTitle())
             If bufResult = Windows.Forms.DialogResult.Yes Then
                 Try
                     IO.Directory.CreateDirectory(folderToSave.Text)
@@ -114,7 +114,7 @@ Public Class Form1
         Catch ex As Exception
             MsgBox("以下のファイルのオープンに失敗しました。" & vbCrLf & tempFile & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, msgBoxTitle())
             saveOptions = False
-            End
+            Exit Function
         End Try
         sw.WriteLine("URL:" & URL.Text)
         sw.WriteLine("saveAllText:" & saveAllText.Checked)
@@ -187,13 +187,19 @@ Public Class Form1
 
     Private Sub HTMLソースを取得(ByVal theURL As String, ByRef theSource As String)
         Dim req As System.Net.WebRequest = System.Net.WebRequest.Create(theURL)
-        Dim res As System.Net.WebResponse = req.GetResponse()
-        ' Board pages are decoded as EUC-JP.
-        Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("euc-jp")
-        Dim stream As System.IO.Stream = res.GetResponseStream()
-        Dim sr As System.IO.StreamReader = New System.IO.StreamReader(stream, enc)
-        theSource = sr.ReadToEnd()
-        sr.Close()
+        Try
+            Dim res As System.Net.WebResponse = req.GetResponse()
+            ' Board pages are decoded as EUC-JP.
+            Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("euc-jp")
+            Dim stream As System.IO.Stream = res.GetResponseStream()
+            Dim sr As System.IO.StreamReader = New System.IO.StreamReader(stream, enc)
+            theSource = sr.ReadToEnd()
+            sr.Close()
+        Catch ex As Exception
+            ' An HTTP error or a dropped connection gives an empty source, which the callers report
+            ' as a failed page or message.
+            theSource = ""
+        End Try
     End Sub
     Private Sub 調査のために保存(ByVal theSource As String)
         Dim tempFile As String = Application.ExecutablePath.Substring(0, Application.ExecutablePath.LastIndexOf("\")) & "\調査.html"

@@ -52,6 +52,21 @@ Public Class DownloadTests
         Assert.Equal({"終了しました。"}, Execute("OK"))
         Assert.Equal(Enumerable.Range(1, 11).Select(Function(n) "board" & n.ToString("00") & ".html"), SavedNames())
         Assert.Equal("11", Numbers("board01.html"))
+
+        ' When the board can no longer be reached mid-run, each message left is marked as failed.
+        Array.ForEach(IO.Directory.GetFiles(folder), AddressOf IO.File.Delete)
+        SetBox("limitNumber", "100")
+        Dim drop As New Timer With {.Interval = 500}
+        AddHandler drop.Tick, Sub()
+                                  drop.Stop()
+                                  Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", 1)
+                              End Sub
+        drop.Start()
+        Assert.Equal({"終了しました。"}, Execute("OK"))
+        Dim kept() As String = Numbers("board.html").Split(","c)
+        Assert.Equal({"11", "0"}, {kept.First(), kept.Last()})
+        Assert.Equal(11, kept.Length)
+        Assert.EndsWith("</body></html>" & Environment.NewLine, Saved("board.html"))
         Quit(form)
     End Sub
 
