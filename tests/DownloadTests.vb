@@ -34,6 +34,16 @@ Public Class DownloadTests
             Cast(Of Text.RegularExpressions.Match).Select(Function(m) If(m.Groups(1).Success, m.Groups(1).Value, "0")))
     End Function
 
+    ''' <summary>Does action once, half a second into the run that starts next.</summary>
+    Private Sub MidRun(ByVal action As Action)
+        Dim timer As New Timer With {.Interval = 500}
+        AddHandler timer.Tick, Sub()
+                                   timer.Stop()
+                                   action()
+                               End Sub
+        timer.Start()
+    End Sub
+
     <Fact>
     Public Sub AllMessagesAreSavedNewestFirstIntoNumberedFiles()
         SetBox("limitNumber", "4")
@@ -56,12 +66,7 @@ Public Class DownloadTests
         ' When the board can no longer be reached mid-run, each message left is marked as failed.
         Array.ForEach(IO.Directory.GetFiles(folder), AddressOf IO.File.Delete)
         SetBox("limitNumber", "100")
-        Dim drop As New Timer With {.Interval = 500}
-        AddHandler drop.Tick, Sub()
-                                  drop.Stop()
-                                  Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", 1)
-                              End Sub
-        drop.Start()
+        MidRun(Sub() Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", 1))
         Assert.Equal({"終了しました。"}, Execute("OK"))
         Dim kept() As String = Numbers("board.html").Split(","c)
         Assert.Equal({"11", "0"}, {kept.First(), kept.Last()})
@@ -105,12 +110,7 @@ Public Class DownloadTests
 
     <Fact>
     Public Sub AbortStopsAfterTheCurrentMessageAndClosesTheFile()
-        Dim abort As New Timer With {.Interval = 500}
-        AddHandler abort.Tick, Sub()
-                                   abort.Stop()
-                                   Find(Of Button)(form, "abortButton").PerformClick()
-                               End Sub
-        abort.Start()
+        MidRun(Sub() Find(Of Button)(form, "abortButton").PerformClick())
         Assert.Equal({"中断しました。"}, Execute("OK"))
         Dim kept As String = Numbers("board.html")
         Assert.StartsWith("11", kept)
