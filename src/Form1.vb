@@ -92,7 +92,7 @@ Public Class Form1
         End If
 
         If fileName.Text.Trim = "" Then
-            Dim bufResult As DialogResult = MsgBox("保存ファイル名を指定してください。", MsgBoxStyle.Exclamation, msgBoxTitle())
+            MsgBox("保存ファイル名を指定してください。", MsgBoxStyle.Exclamation, msgBoxTitle())
             Return False
         End If
         If System.Text.RegularExpressions.Regex.IsMatch(fileName.Text, "[\\/:\*\?<>\|]") Then
@@ -348,7 +348,6 @@ Public Class Form1
         Dim urlBase As String = System.Text.RegularExpressions.Regex.Replace(lastArticleURL, "(&mid=)[0-9]+$", "$1")
 
         Dim fromNo, toNo, step_No As Integer
-        Dim fileNo As Integer = 0
 
         If saveAllText.Checked Then
             fromNo = 1
@@ -379,9 +378,9 @@ Public Class Form1
         '-- 取得&保存
         Dim sourceHTML As String = ""
         progressBar.Value = 0
-        Dim fllNo As Integer = 0
+        Dim fileNo As Integer = 0
         Dim sw As IO.StreamWriter = Nothing
-        sw = 保存ファイルの新規オープン(fllNo, fileNumWillBe)
+        sw = 保存ファイルの新規オープン(fileNo, fileNumWillBe)
         If sw Is Nothing Then
             ダイアログを処理終了の状態にする()
             Return
@@ -393,7 +392,7 @@ Public Class Form1
             ' each new file.
             If sw Is Nothing Then
                 gotMsgCount = 0
-                sw = 保存ファイルの新規オープン(fllNo, fileNumWillBe)
+                sw = 保存ファイルの新規オープン(fileNo, fileNumWillBe)
                 If sw Is Nothing Then
                     ダイアログを処理終了の状態にする()
                     Return
@@ -529,12 +528,12 @@ Public Class Form1
         Dim bufUrlList As New ArrayList
 
         Dim app As Object = CreateObject("Shell.Application")
-        Dim ie2 As InternetExplorer
+        Dim ie As InternetExplorer
         Dim win As Object = app.Windows
-        For Each ie2 In win
-            If isYahooBBSurl(ie2.LocationURL) Then
-                bufNameList.Add(ie2.LocationName)
-                bufUrlList.Add(ie2.LocationURL)
+        For Each ie In win
+            If isYahooBBSurl(ie.LocationURL) Then
+                bufNameList.Add(ie.LocationName)
+                bufUrlList.Add(ie.LocationURL)
             End If
         Next
 
