@@ -7,9 +7,9 @@ Public Class DownloadTests
     Public Sub New()
         UseBoard()
         form = ShowForm1()
-        Find(Of TextBox)(form, "URL").Text = "http://messages.yahoo.co.jp/bbs?.mm=sample_board"
-        Find(Of TextBox)(form, "folderToSave").Text = folder
-        Find(Of TextBox)(form, "fileName").Text = "board"
+        SetBox("URL", "http://messages.yahoo.co.jp/bbs?.mm=sample_board")
+        SetBox("folderToSave", folder)
+        SetBox("fileName", "board")
     End Sub
 
     Private Sub SetBox(ByVal name As String, ByVal value As String)
